@@ -1,10 +1,4 @@
-Imports MyForm = MyLibrary.LibForm
-Imports MyDialog = MyLibrary.LibDialog
-Imports MyWeb = MyLibrary.LibWebBrowser
 Imports System.IO
-Imports MyLibrary
-Imports mCommon = MyLibrary.LibCommon
-Imports mShortCut = MyLibrary.LibShortCut
 
 Public Class FormMain
 

@@ -181,10 +181,10 @@ Module MyWeb
 						' removed on the line below. When Base ends with "/", the first call only
 						' drops that slash, so N "../" climb N folders.
 						Do While Left(Wrk, 3) = "../"
-							S = Path.GetDirectoryName(S)
+							S = IO.Path.GetDirectoryName(S)
 							Wrk = Right(Wrk, Len(Wrk) - 3)
 						Loop
-						Wrk = Path.GetDirectoryName(S) & "/" & CStr(IIf(Left(Wrk, 1) <> "/", Wrk, Right(Wrk, Len(Wrk) - 1)))
+						Wrk = IO.Path.GetDirectoryName(S) & "/" & CStr(IIf(Left(Wrk, 1) <> "/", Wrk, Right(Wrk, Len(Wrk) - 1)))
 					End If
 				End If
 			End If
@@ -230,7 +230,7 @@ Skip_AddAry:
 		If (FlgLnk And EnumWebLinkAbstract.SORT_FILETYPE) = EnumWebLinkAbstract.SORT_FILETYPE Then
 			ReDim D(UBound(Srt))
 			For jl = 0 To UBound(Srt)
-				D(jl) = Path.GetExtension(Srt(jl))
+				D(jl) = IO.Path.GetExtension(Srt(jl))
 			Next
 			Idx = CommonSort.Get_SortString(D, CType(IIf((FlgLnk And EnumWebLinkAbstract.SORT_DOWN) = EnumWebLinkAbstract.SORT_DOWN, SortOrder.Descending, SortOrder.Ascending), SortOrder))
 

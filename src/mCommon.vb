@@ -472,7 +472,7 @@ Module mCommon
 		End If
 
 		If FlgKil Then
-			MyForm.Window_Close(mFile.Name(FileName) & " - WZ6(sdi) / " & mFile.get_Path(FileName))
+			MyForm.Window_Close(mFile.Name(FileName) & " - WZ6(sdi) / " & mFile.Path(FileName))
 		End If
 
 		LaunchApplication_by_File("C:\Program Files" & IIf(ModeBit = 64, " (x86)", "") & "\WZ EDITOR 6\wzeditor.exe", """" & FileName & """ /sdi",,, False)
