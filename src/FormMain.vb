@@ -158,6 +158,8 @@ Public Class FormMain
             PanelMain.Height = ButtonMakeShortCut.Top - 4
             PanelSetup.Visible = False
 
+            If Invisible Then Me.BeginInvoke(New MethodInvoker(AddressOf Me.Hide))
+
         End If
 
     End Sub

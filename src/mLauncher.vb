@@ -154,8 +154,6 @@ Module mLauncher
 		Dim ic As Integer
 		Dim ie As Integer = 0
 
-		If Invisible Then FormMain.Hide()
-
 		If Not mCommon.LaunchApplication_by_File(FileName, Param, True, ProcessWindowStyle.Normal, False) Then Exit Sub
 
 		hWnd = MyForm.FindWindowListAPI_Wait("", Cap, LIMIT_LOGIN)
