@@ -448,6 +448,8 @@ Module mCommon
 
 		Try
 			oProcess.StartInfo.WindowStyle = Win
+			REM Mono (Linux) はアドレスを既定のブラウザに渡せないので、xdg-open に直接渡す
+			If Environment.OSVersion.Platform = PlatformID.Unix AndAlso LCase(FileName) Like "http*://*" Then Param = """" & FileName & """" : FileName = "xdg-open"
 			oProcess = Process.Start(New ProcessStartInfo(FileName, Param) With {.WindowStyle = Win})
 		Catch ex As Exception
 			If FlgMes Then MsgBox(ex.Message, MsgBoxStyle.Critical, "LaunchApplication_by_File アプリケーション起動不可")

@@ -61,6 +61,27 @@ Friend Module Ui
         Return Seen
     End Function
 
+    ''' <summary>
+    ''' Runs Action and answers the file chooser it opens: types FileName and presses Open, or
+    ''' presses Cancel when FileName is Nothing.
+    ''' </summary>
+    Public Sub ChooseFile(FileName As String, Action As Action)
+        Dim Tick As New Timer With {.Interval = 200}
+        AddHandler Tick.Tick, Sub()
+                                  For Each Dialog As Form In Application.OpenForms.Cast(Of Form).ToList()
+                                      Dim Buttons = Dialog.Controls.OfType(Of Button)().ToList()
+                                      If Not Dialog.Visible OrElse Not Buttons.Any(Function(B) B.Text = "Open") Then Continue For
+                                      Tick.Stop()
+                                      If FileName IsNot Nothing Then Dialog.Controls.OfType(Of ComboBox)().Last(Function(C) C.GetType() Is GetType(ComboBox)).Text = FileName
+                                      Dim Press = Buttons.First(Function(B) B.Text = If(FileName Is Nothing, "Cancel", "Open"))
+                                      GetType(Button).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Press, {EventArgs.Empty})
+                                  Next
+                              End Sub
+        Tick.Start()
+        Action()
+        Tick.Stop()
+    End Sub
+
     ''' <summary>Value of an option in a command line, such as "/id".</summary>
     Public Function Arg(CommandLine As String, Opt As String) As String
         Dim Words = CommandLine.Split(" "c).ToList()
