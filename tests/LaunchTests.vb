@@ -49,7 +49,9 @@ Public Class LaunchTests
         Dim Visible As New List(Of String)
         Dim Run = Launch("/mode 3 " & LogIn() & " /invisible", IO.Path.Combine(IO.Path.GetTempPath(), "tl-invisible.log"))
 
+        Dim Deadline As Date = Now.AddSeconds(90)
         Do Until Run.WaitForExit(500)
+            Assert.True(Now < Deadline, "the launch did not end")
             Dim Search As New ProcessStartInfo("xdotool", "search --onlyvisible --name Ver\.") With {.UseShellExecute = False, .RedirectStandardOutput = True}
             Using Xdo = Process.Start(Search)
                 Visible.AddRange(Xdo.StandardOutput.ReadToEnd().Split({ControlChars.Lf}, StringSplitOptions.RemoveEmptyEntries))
