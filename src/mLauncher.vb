@@ -153,6 +153,7 @@ Module mLauncher
 		Dim hBtn As Integer
 		Dim ic As Integer
 		Dim ie As Integer = 0
+		Dim Cls As String
 
 		If Not mCommon.LaunchApplication_by_File(FileName, Param, True, ProcessWindowStyle.Normal, False) Then Exit Sub
 
@@ -161,10 +162,11 @@ Module mLauncher
 
 		hChd = MyForm.Get_ChildWindowHandleList(hWnd(0))
 		For ic = 0 To UBound(hChd)
-			If UCase(MyForm.MyGetClassName(hChd(ic))) Like "*EDIT*" And ie <= UBound(Txt) Then
+			Cls = UCase(MyForm.MyGetClassName(hChd(ic)))
+			If Cls Like "*EDIT*" And ie <= UBound(Txt) Then
 				If Txt(ie) <> "" Then Call WindowsAPI.SendMessage(hChd(ic), WM_SETTEXT, 0, Txt(ie))
 				ie += 1
-			ElseIf UCase(MyForm.MyGetClassName(hChd(ic))) Like "*BUTTON*" And MyForm.MyGetWindowText(hChd(ic)) Like "*ログイン*" Then
+			ElseIf Cls Like "*BUTTON*" And MyForm.MyGetWindowText(hChd(ic)) Like "*ログイン*" Then
 				hBtn = hChd(ic)
 			End If
 		Next

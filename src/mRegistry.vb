@@ -31,22 +31,19 @@ Module mRegistry
 
 	REM *	キーにある値の名前の一覧を得る (無いときは Nothing)
 	Public Function Registry_GetKeyList(ByVal Hive As Integer, ByVal SubKey As String, Optional ByVal FlgMes As Boolean = False) As String()
-		Dim Key As RegistryKey = Registry_OpenKey(Hive, SubKey, FlgMes)
-
-		If IsNothing(Key) Then Return Nothing
-		Dim List() As String = Key.GetValueNames()
-		Key.Close()
-
-		If List.Length = 0 Then Return Nothing
-		Return List
+		Return Registry_GetNames(Hive, SubKey, FlgMes, Function(Key) Key.GetValueNames())
 	End Function
 
 	REM *	サブキーの一覧を得る (無いときは Nothing)
 	Public Function Registry_GetSubKeyList(ByVal Hive As Integer, ByVal SubKey As String, Optional ByVal FlgMes As Boolean = False) As String()
+		Return Registry_GetNames(Hive, SubKey, FlgMes, Function(Key) Key.GetSubKeyNames())
+	End Function
+
+	Private Function Registry_GetNames(ByVal Hive As Integer, ByVal SubKey As String, ByVal FlgMes As Boolean, ByVal GetNames As Func(Of RegistryKey, String())) As String()
 		Dim Key As RegistryKey = Registry_OpenKey(Hive, SubKey, FlgMes)
 
 		If IsNothing(Key) Then Return Nothing
-		Dim List() As String = Key.GetSubKeyNames()
+		Dim List() As String = GetNames(Key)
 		Key.Close()
 
 		If List.Length = 0 Then Return Nothing

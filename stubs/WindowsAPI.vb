@@ -31,10 +31,8 @@ Module WindowsAPI
 
 		If Found >= 0 Then Val = Lines(Found).Substring(Lines(Found).IndexOf("="c) + 1).Trim()
 		If Val Is Nothing Then Val = ""
-		If Val.Length > nSize - 1 Then Val = Val.Substring(0, nSize - 1)
 
-		lpReturnedString = Val & Chr(0) & Mid(lpReturnedString, Val.Length + 2)
-		Return Val.Length
+		Return CopyOut(Val, lpReturnedString, nSize)
 	End Function
 
 	Public Function WritePrivateProfileString(ByVal lpApplicationName As String, ByVal lpKeyName As String, ByVal lpString As String, ByVal lpFileName As String) As Integer
