@@ -47,10 +47,11 @@ Module CommonSort
             V = Integer.MinValue
             For J = 0 To UBound(List)
                 N = Integer.MaxValue
+                I = -1
                 For K = 0 To UBound(List)
                     ' The strict "<" keeps the earliest index among equal values, so ties stay in
                     ' their original order. For example, {5,3,5} gives {1,0,2}.
-                    If (Not Done(K)) And (List(K) < N) Then
+                    If (Not Done(K)) And (I = -1 Or List(K) < N) Then
                         I = K
                         N = List(K)
                     End If
@@ -66,10 +67,11 @@ Module CommonSort
             N = Integer.MaxValue
             For J = 0 To UBound(List)
                 V = Integer.MinValue
+                I = -1
                 For K = 0 To UBound(List)
                     ' The strict "<" again picks the earliest index among equals. For example,
                     ' {5,3,5} descending gives {0,2,1}.
-                    If Not Done(K) And (V < List(K)) Then
+                    If Not Done(K) And (I = -1 Or V < List(K)) Then
                         I = K
                         V = List(K)
                     End If
@@ -104,8 +106,9 @@ Module CommonSort
             V = Long.MinValue
             For J = 0 To UBound(List)
                 N = Long.MaxValue
+                I = -1
                 For K = 0 To UBound(List)
-                    If (Not Done(K)) And (List(K) < N) Then
+                    If (Not Done(K)) And (I = -1 Or List(K) < N) Then
                         I = K
                         N = List(K)
                     End If
@@ -119,8 +122,9 @@ Module CommonSort
             N = Long.MaxValue
             For J = 0 To UBound(List)
                 V = Long.MinValue
+                I = -1
                 For K = 0 To UBound(List)
-                    If Not Done(K) And (V < List(K)) Then
+                    If Not Done(K) And (I = -1 Or V < List(K)) Then
                         I = K
                         V = List(K)
                     End If
@@ -155,8 +159,9 @@ Module CommonSort
             V = Double.MinValue
             For J = 0 To UBound(List)
                 N = Double.MaxValue
+                I = -1
                 For K = 0 To UBound(List)
-                    If (Not Done(K)) And (List(K) < N) Then
+                    If (Not Done(K)) And (I = -1 Or List(K) < N) Then
                         I = K
                         N = List(K)
                     End If
@@ -170,8 +175,9 @@ Module CommonSort
             N = Double.MaxValue
             For J = 0 To UBound(List)
                 V = Double.MinValue
+                I = -1
                 For K = 0 To UBound(List)
-                    If Not Done(K) And (V < List(K)) Then
+                    If Not Done(K) And (I = -1 Or V < List(K)) Then
                         I = K
                         V = List(K)
                     End If
@@ -208,10 +214,11 @@ Module CommonSort
         If Dir = SortOrder.Ascending Then
             For J = 0 To UBound(List)
                 N = Nothing
+                I = -1
                 For K = 0 To UBound(List)
                     ' Because of "<=", the last of several equal strings wins. Ties therefore come
                     ' out in reverse original order: {"b","a","b"} gives {1,2,0}.
-                    If Not Done(K) And (IsNothing(N) Or (List(K) <= N)) Then
+                    If Not Done(K) And (I = -1 Or (List(K) <= N)) Then
                         I = K
                         N = List(K)
                     End If
@@ -223,9 +230,10 @@ Module CommonSort
         Else
             For J = 0 To UBound(List)
                 V = Nothing
+                I = -1
                 For K = 0 To UBound(List)
                     ' The "<=" here also makes the last equal string win.
-                    If Not Done(K) And (IsNothing(V) Or (V <= List(K))) Then
+                    If Not Done(K) And (I = -1 Or (V <= List(K))) Then
                         I = K
                         V = List(K)
                     End If
@@ -259,8 +267,9 @@ Module CommonSort
             V = DateTime.MinValue
             For J = 0 To UBound(List)
                 N = DateTime.MaxValue
+                I = -1
                 For K = 0 To UBound(List)
-                    If (Not Done(K)) And (List(K) < N) Then
+                    If (Not Done(K)) And (I = -1 Or List(K) < N) Then
                         I = K
                         N = List(K)
                     End If
@@ -274,8 +283,9 @@ Module CommonSort
             N = DateTime.MaxValue
             For J = 0 To UBound(List)
                 V = DateTime.MinValue
+                I = -1
                 For K = 0 To UBound(List)
-                    If Not Done(K) And (V < List(K)) Then
+                    If Not Done(K) And (I = -1 Or V < List(K)) Then
                         I = K
                         V = List(K)
                     End If

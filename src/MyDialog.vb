@@ -27,7 +27,7 @@ Module MyDialog
                 Return ""
             End If
 
-            IDir = .InitialDirectory
+            IDir = IO.Path.GetDirectoryName(.FileName)
             Return .FileName
         End With
     End Function
@@ -53,7 +53,7 @@ Module MyDialog
                 Return ""
             End If
 
-            IDir = .InitialDirectory
+            IDir = IO.Path.GetDirectoryName(.FileName)
             Return .FileName
         End With
     End Function

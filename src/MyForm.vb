@@ -399,6 +399,7 @@ Module MyForm
                 AddStr(FontNameCache, fm.Name)
             Next
         End If
+        FontsC.Dispose()
 
         For i As Integer = 0 To UBound(FontNameCache)
             If FontName = FontNameCache(i) Then Return True

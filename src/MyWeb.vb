@@ -5,7 +5,7 @@ Imports Microsoft.Win32
 Imports System.Threading
 
 Module MyWeb
-	Const LIMIT_DEFAULT_TIMEOUT As Integer = 30
+	Const LIMIT_DEFAULT_TIMEOUT As Integer = 30000
 	Const SIZE_RECV_BUFFER As Integer = 4096
 
 	Private AssignProxy As String = ""
@@ -39,7 +39,7 @@ Module MyWeb
 	Public Sub WebBrowser_InitDefault(ByVal Obj As System.Windows.Forms.WebBrowser, ByVal FlgSilent As Boolean)
 		With Obj
 			.AllowWebBrowserDrop = False
-			.ScriptErrorsSuppressed = True
+			.ScriptErrorsSuppressed = FlgSilent
 		End With
 	End Sub
 
@@ -140,7 +140,7 @@ Module MyWeb
 					Ret = HtmlTagGet(Src, Ofst, "A", HDir)
 				End If
 
-				If Ret = "" Then
+				If IsNothing(Ret) Then
 					FlgLmt = False
 				Else
 					L = InString(1, HDir, "href="",HREF=""", 0, -1)
@@ -177,14 +177,14 @@ Module MyWeb
 						Wrk = Href & Wrk
 					Else
 						S = Href
-						' Each leading "../" removes one GetDirectoryName level, and one more is
-						' removed on the line below. When Base ends with "/", the first call only
-						' drops that slash, so N "../" climb N folders.
+						' Each leading "../" cuts S back to its last "/", and one more level is cut
+						' on the line below. When Base ends with "/", the first cut only drops that
+						' slash, so N "../" climb N folders.
 						Do While Left(Wrk, 3) = "../"
-							S = IO.Path.GetDirectoryName(S)
+							S = Left(S, InStrRev(S, "/") - 1)
 							Wrk = Right(Wrk, Len(Wrk) - 3)
 						Loop
-						Wrk = IO.Path.GetDirectoryName(S) & "/" & CStr(IIf(Left(Wrk, 1) <> "/", Wrk, Right(Wrk, Len(Wrk) - 1)))
+						Wrk = Left(S, InStrRev(S, "/") - 1) & "/" & CStr(IIf(Left(Wrk, 1) <> "/", Wrk, Right(Wrk, Len(Wrk) - 1)))
 					End If
 				End If
 			End If
@@ -232,10 +232,11 @@ Skip_AddAry:
 			For jl = 0 To UBound(Srt)
 				D(jl) = IO.Path.GetExtension(Srt(jl))
 			Next
+			ReDim Rsl(UBound(Srt))
 			Idx = CommonSort.Get_SortString(D, CType(IIf((FlgLnk And EnumWebLinkAbstract.SORT_DOWN) = EnumWebLinkAbstract.SORT_DOWN, SortOrder.Descending, SortOrder.Ascending), SortOrder))
 
 			For jl = 0 To UBound(Srt)
-				Rsl(Idx(jl)) = Srt(jl)
+				Rsl(jl) = Srt(Idx(jl))
 			Next
 		End If
 
@@ -421,7 +422,7 @@ Err_:
 
 		Nms = ObjDOC.All.GetElementsByName(Nam)
 
-		If Nms.Count <= 0 Then Return Nothing
+		If Nms.Count <= Idx Then Return Nothing
 
 		GetElementByName = CType(Nms.Item(Idx), System.Windows.Forms.HtmlElement)
 	End Function
@@ -655,12 +656,12 @@ Err_:
 
 	Public Function Convert_HTMLSpecialChar(ByVal Txt As String) As String
 		Txt = Replace(Txt, "&quot;", """")
-		Txt = Replace(Txt, "&amp;", "&")
 		Txt = Replace(Txt, "&lt;", "<")
 		Txt = Replace(Txt, "&gt;", ">")
 		Txt = Replace(Txt, "&nbsp;", " ")
 		Txt = Replace(Txt, "&#39;", "'")
 		Txt = Replace(Txt, "&copy;", "(C)")
+		Txt = Replace(Txt, "&amp;", "&")
 
 		Return Txt
 	End Function
@@ -683,8 +684,8 @@ Err_:
 	''' <summary>
 	''' Finds, from Ofst on, the first tag whose first space-separated word equals Tag and returns
 	''' the text up to its matching close tag. Pull receives the attribute text after the tag name.
-	''' Ofst is moved forward by reference, so a caller can keep scanning. Returns "" when no such
-	''' tag exists or it never closes.
+	''' Ofst is moved forward by reference, so a caller can keep scanning. Returns Nothing when no
+	''' such tag exists or it never closes.
 	''' </summary>
 	Public Function HtmlTagGet(ByVal Txt As String, ByRef Ofst As Integer, ByVal Tag As String, Optional ByRef Pull As String = "") As String
 		Dim Cnt As Integer, Nst As Integer, Chr2 As String, Ntg As String, Cmp As String, Pos As Integer, Shift As Integer
@@ -693,7 +694,7 @@ Err_:
 
 		While True
 			Pos = InStr(Ofst, Txt, "<")
-			If Pos = 0 Then Return ""
+			If Pos = 0 Then Return Nothing
 
 			Ntg = Get_StrEnclose(Txt, "<", ">", 0, Pos)
 			' Only LF is turned into a space, so "<a" followed by LF still matches Tag "a". A CR
@@ -720,7 +721,7 @@ Err_:
 
 		While True
 			Pos = InStr(Ofst, Txt, "<")
-			If Pos = 0 Then Return ""
+			If Pos = 0 Then Return Nothing
 
 			Cmp = Mid(Txt, Pos + 1, 2)
 			' Every tag is counted as an opening unless it starts with "/". The only exceptions
@@ -755,11 +756,11 @@ Err_:
 
 		ixm = 0
 		Do
-			' The "<Tag " form is searched first. "<Tag>" is used only when no spaced form remains
-			' after Ofs.
+			' The nearer of the "<Tag " and "<Tag>" forms after Ofs is taken.
 			P1 = InStr(Ofs, Xml, "<" & Tag & " ")
-			If P1 = 0 Then
-				P1 = InStr(Ofs, Xml, "<" & Tag & ">")
+			P2 = InStr(Ofs, Xml, "<" & Tag & ">")
+			If P1 = 0 Or (P2 <> 0 And P2 < P1) Then
+				P1 = P2
 				If P1 = 0 Then Exit Do
 			End If
 
@@ -793,23 +794,21 @@ Err_:
 
 	'//DownLoad
 	Public Function DownLoad(ByVal Url As String, Optional ByVal FileName As String = "") As Byte()
-		Dim WC As New WebClient
-		DownLoad = WC.DownloadData(Url)
-		If FileName <> "" Then File.WriteAllBytes(FileName, DownLoad)
-
-		WC.Dispose()
+		Using WC As New WebClient
+			DownLoad = WC.DownloadData(Url)
+			If FileName <> "" Then File.WriteAllBytes(FileName, DownLoad)
+		End Using
 	End Function
 
 	''' <summary>
 	''' Sends the public UserAgent built by WebBrowser_GetModeIE. AssignProxy is not used here.
 	''' </summary>
 	Public Function DownLoadWithUserAgent(ByVal Url As String, Optional ByVal FileName As String = "") As Byte()
-		Dim WC As New WebClient
-		WC.Headers.Add("User-Agent", UserAgent)
-		DownLoadWithUserAgent = WC.DownloadData(Url)
-		If FileName <> "" Then File.WriteAllBytes(FileName, DownLoadWithUserAgent)
-
-		WC.Dispose()
+		Using WC As New WebClient
+			WC.Headers.Add("User-Agent", UserAgent)
+			DownLoadWithUserAgent = WC.DownloadData(Url)
+			If FileName <> "" Then File.WriteAllBytes(FileName, DownLoadWithUserAgent)
+		End Using
 	End Function
 
 	Public Function DownLoadBinaryFileWithoutUserAgent(ByVal Url As String, Optional ByVal TimeOut As Integer = 100000, _
@@ -878,23 +877,24 @@ Err_:
 									Optional ByVal FlgCur As Boolean = False, _
 									Optional ByVal TimeLimit As Long = LIMIT_DEFAULT_TIMEOUT, _
 									Optional ByRef PrgTim As Long = 0) As Byte()
-		Dim cInet As New WebClient
+		Using cInet As New WebClient
 
-		cInet.CancelAsync()
+			cInet.CancelAsync()
 
-		DownLoadGetTime = cInet.DownloadData(Url)
-		If FileName <> "" Then File.WriteAllBytes(FileName, DownLoadGetTime)
+			If FlgCur Then
+				Cursor.Current = Cursors.WaitCursor
+			End If
 
-		If FlgCur Then
-			Cursor.Current = Cursors.WaitCursor
-		End If
+			DownLoadGetTime = cInet.DownloadData(Url)
+			If FileName <> "" Then File.WriteAllBytes(FileName, DownLoadGetTime)
 
-		If IsNothing(DownLoadGetTime) Then
-			Return Nothing
-		End If
+			If IsNothing(DownLoadGetTime) Then
+				Return Nothing
+			End If
 
-		If FileName <> "" Then File.WriteAllBytes(FileName, DownLoadGetTime)
-		If FlgCur Then Cursor.Current = Cursors.Default
+			If FileName <> "" Then File.WriteAllBytes(FileName, DownLoadGetTime)
+			If FlgCur Then Cursor.Current = Cursors.Default
+		End Using
 	End Function
 
 	Public Function DownLoadTextWithoutUserAgent(ByVal Url As String, ByVal Enc As System.Text.Encoding, Optional ByVal TimeOut As Integer = 100000, _

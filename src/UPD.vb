@@ -17,8 +17,8 @@ Public Class UPD
         Dim length As Integer = 0
         Dim path As String = filename
         Dim url As String = addr
-        Dim sock As Stream
-        Dim fs As FileStream
+        Dim sock As Stream = Nothing
+        Dim fs As FileStream = Nothing
         Dim block As Boolean = True
 
         Try
@@ -44,6 +44,10 @@ Public Class UPD
             Return ""
         Catch ex As Exception
             Return ex.Message
+        Finally
+            If fs IsNot Nothing Then fs.Close()
+            If sock IsNot Nothing Then sock.Close()
+            If response IsNot Nothing Then response.Close()
         End Try
     End Function
 End Class

@@ -490,7 +490,7 @@ Module mCommon
 	Public Function Check_SameDay(ByVal Date_A As Date, ByVal Date_B As Date) As Boolean
 		Dim res As Boolean = True
 
-		If Date_B.Year = 1899 Then
+		If Date_B.Year = 1 Then
 			Date_B = CDate(Date.Today & " " & Date_B)
 		End If
 
@@ -536,15 +536,15 @@ Module mCommon
 	REM * [O]PastMinute: 経過分数
 	REM * [O]PastSecond: 経過秒数
 	REM * RETURN       : ミリ秒差
-	Public Function Get_TimerMinute(ByVal StartTime As Integer, Optional PastHour As Integer = 0, Optional PastMinute As Integer = 0, Optional PastSecond As Integer = 0) As Integer
+	Public Function Get_TimerMinute(ByVal StartTime As Integer, Optional ByRef PastHour As Integer = 0, Optional ByRef PastMinute As Integer = 0, Optional ByRef PastSecond As Integer = 0) As Integer
 		Dim res As Integer
 		Dim ab As Long
 
 		ab = WindowsAPI.timeGetTime - StartTime
 		res = ab
-		PastHour = ab / (60 * 60 * 1000)
-		PastMinute = ab / (60 * 1000)
-		PastSecond = ab / 1000
+		PastHour = ab \ (60 * 60 * 1000)
+		PastMinute = ab \ (60 * 1000)
+		PastSecond = ab \ 1000
 
 		Return res
 	End Function
@@ -835,8 +835,10 @@ Module mCommon
 	REM * [I]Txt : 文字列
 	Public Sub Print_Shadow(g As System.Drawing.Graphics, xx As Integer, yy As Integer, Txt As String, Col As System.Drawing.Color)
 
-		g.DrawString(Txt, New Drawing.Font("MS UI Gothic", 9), Brushes.Black, CSng(xx + 1), CSng(yy + 1))
-		g.DrawString(Txt, New Drawing.Font("MS UI Gothic", 9), Brushes.White, CSng(xx),CSng(yy))
+		Using Fnt As New Drawing.Font("MS UI Gothic", 9), Brs As New SolidBrush(Col)
+			g.DrawString(Txt, Fnt, Brushes.Black, CSng(xx + 1), CSng(yy + 1))
+			g.DrawString(Txt, Fnt, Brs, CSng(xx),CSng(yy))
+		End Using
 	End Sub
 
 	REM * 音を鳴らす

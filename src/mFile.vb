@@ -26,7 +26,7 @@ Private Declare Function GetTempPath Lib "kernel32.dll" Alias "GetTempPathA" (By
 
 Private Declare Function SHGetPathFromIDList Lib "shell32.dll" Alias "SHGetPathFromIDList" (ByVal pidl As Integer, ByVal pszPath As String) As Integer
 Private Declare Sub SHAddToRecentDocs Lib "shell32.dll" (ByVal uFlag As Integer, ByVal pv As Integer)
-Private Declare Function SHFileOperation Lib "shell32.dll" Alias "SHFileOperationA" (lpFileOp As SHFILEOPSTRUCT) As Integer
+Private Declare Function SHFileOperation Lib "shell32.dll" Alias "SHFileOperationA" (ByRef lpFileOp As SHFILEOPSTRUCT) As Integer
 Private Declare Function SHBrowseForFolder Lib "shell32.dll" Alias "SHBrowseForFolder" (lpbi As BROWSEINFO) As Integer
 
 'フォルダダイアログ用定数
@@ -127,6 +127,7 @@ Public Sub File_Copy(ByRef file_a As String, ByRef Folder As String, Optional By
 			System.IO.File.Copy(File1, _
 															System.IO.Path.Combine(Folder, System.IO.Path.GetFileName(File1)), True)
 		Catch ex
+			Throw
 		End Try
 	Next
 
@@ -143,8 +144,8 @@ Public Sub File_Move(ByRef file_a As String, ByRef file_b As String _
 	With lpFileOp
 		.hwnd = m_Object.Handle.ToInt32()
 		.wFunc = FO_MOVE
-		.pFrom = file_a
-		.pTo = file_b
+		.pFrom = file_a & vbNullChar
+		.pTo = file_b & vbNullChar
 		.fFlags = CType(Flags, Short)
 	End With
 
@@ -166,7 +167,7 @@ Public Sub File_Delete(ByRef file_a As String _
 	With lpFileOp
 		.hwnd = m_Object.Handle.ToInt32()
 		.wFunc = FO_DELETE
-		.pFrom = file_a
+		.pFrom = file_a & vbNullChar
 		.fFlags = CType(Flags, Short)
 	End With
 
@@ -187,8 +188,8 @@ Public Sub File_Rename(ByRef file_a As String, _
 	With lpFileOp
 		.hwnd = m_Object.Handle.ToInt32()
 		.wFunc = FO_RENAME
-		.pFrom = file_a
-		.pTo = file_b
+		.pFrom = file_a & vbNullChar
+		.pTo = file_b & vbNullChar
 		.fFlags = CType(Flags, Short)
 	End With
 
@@ -445,6 +446,7 @@ Public Function OpenReadString(Optional ByRef FileName As String = "" _
 
 	Dim File As Integer = OpenRead(FileName, ENUM_FILE_TYPE.TEXT, Ofst)
 	Dim Str As String
+	If File = -1 Then Return Buff
 
 	'全行読込み
 	If FlgOsp Then
@@ -485,6 +487,7 @@ Public Function OpenReadToken(Optional ByRef FileName As String = "" _
 																, Optional ByRef FlgWbl As Boolean = Nothing) As String()
 	Dim RetVal(-1) As String, File As Integer = OpenRead(FileName, ENUM_FILE_TYPE.TEXT, Ofst)
 	Dim I As Integer, TMP As String
+	If File = -1 Then Return RetVal
 	While EOF(File) = False
 		TMP = LineInput(File)
 		If Not (FlgWcm And (Left(TMP, 2) = Chr(47) & Chr(47))) And Not (FlgWbl And (TMP = "")) Then
@@ -509,7 +512,7 @@ Public Function WriteCsvFromArray(ByVal FileName As String, ByVal Chart(,) As St
 	For J = 0 To UBound(Chart, 2)
 		For I = 0 To UBound(Chart, 1)
 			Chart(I, J) = Replace(Chart(I, J), """", """""")
-			If InStr(Chart(I, J), """") <> 0 OrElse InStr(Chart(I, J), ",") <> 0 Then _
+			If InStr(Chart(I, J), """") <> 0 OrElse InStr(Chart(I, J), Dlm) <> 0 OrElse InStr(Chart(I, J), vbCr) <> 0 OrElse InStr(Chart(I, J), vbLf) <> 0 Then _
 				Chart(I, J) = """" & Chart(I, J) & """"
 		Next I
 	Next J
@@ -535,12 +538,24 @@ Public Function ReadCsvToArray(Optional ByVal FileName As String = "", Optional 
 	Parser.SetDelimiters(Dlm)
 	While Parser.EndOfData = False
 		FieldData = Parser.ReadFields
-		ReDim Preserve RetVal(0 To UBound(FieldData), 0 To Y)
+		If IsNothing(RetVal) OrElse UBound(FieldData) <= UBound(RetVal, 1) Then
+			' Preserve can change only the last dimension, so a shorter row keeps the width.
+			ReDim Preserve RetVal(0 To If(IsNothing(RetVal), UBound(FieldData), UBound(RetVal, 1)), 0 To Y)
+		Else
+			Dim Wide(UBound(FieldData), Y) As String
+			For X = 0 To UBound(RetVal, 1)
+				For W As Integer = 0 To Y - 1
+					Wide(X, W) = RetVal(X, W)
+				Next W
+			Next X
+			RetVal = Wide
+		End If
 		For X = 0 To UBound(FieldData)
 			RetVal(X, Y) = FieldData(X)
 		Next X
 		Y += 1
 	End While
+	Parser.Close()
 	Return RetVal
 End Function
 
@@ -551,9 +566,11 @@ End Function
 Public Function LoadFromBinaryFile(ByVal FileName As String) As Object
 	Dim SR As New System.IO.FileStream(FileName, IO.FileMode.Open, IO.FileAccess.Read)
 	Dim BF As New BinaryFormatter
-	Dim Obj As Object = BF.Deserialize(SR)
-	Call SR.Close()
-	Return Obj
+	Try
+		Return BF.Deserialize(SR)
+	Finally
+		Call SR.Close()
+	End Try
 End Function
 
 '==============================================================================
@@ -603,6 +620,7 @@ Public Sub MakeFolderAuto(ByRef FileName As String, ByRef RootFolder As String)
 
 	'ファイルオープン
 	File = OpenRead(FileName, ENUM_FILE_TYPE.TEXT)
+	If File = -1 Then Exit Sub
 
 	'事前にルートフォルダの中身をリセット
 	File_Delete(RootFolder)
@@ -700,7 +718,7 @@ Public Function GetShortFileName(ByVal Path As String) As String
 	Dim Buff As String, nLen As Integer
 	Buff = New String(" "c, MAX_PATH)
 	If Path = "" Then Return ""
-	WindowsAPI.GetShortPathNameA(Path, Buff, Len(Buff))
+	If WindowsAPI.GetShortPathNameA(Path, Buff, Len(Buff)) = 0 Then Return ""
 	nLen = InStr(Buff, vbNullChar) - 1
 	Return Left(Buff, nLen)
 End Function

@@ -392,8 +392,8 @@ Go_Token1:
 			Select Case LfCode
 				Case vbCrLf
 					' Searches the reversed text, so the hit is the last LF before Ofst; it is
-					' mapped back to a forward position.
-					Dummy = Len(Txt) - InStr(Len(Txt) - Ofst + 1, StrReverse(Txt), vbLf) + 1
+					' mapped back to the forward position just after it.
+					Dummy = Len(Txt) - InStr(Len(Txt) - Ofst + 1, StrReverse(Txt), vbLf) + 2
 				Case vbLf
 					Dummy = Len(Txt) - InStr(Len(Txt) - Ofst + 1, StrReverse(Txt), vbLf) + 2
 				Case Else
@@ -407,7 +407,7 @@ Go_Token1:
 
 		End If
 
-		If Ofst >= Len(Txt) Then Return ""
+		If Ofst > Len(Txt) Then Return ""
 		Pos = InStr(Ofst, Txt, LfCode)
 		If Pos = 0 Then
 			GetLine = Right(Txt, Len(Txt) - Ofst + 1)
@@ -454,6 +454,7 @@ Go_Token1:
 				'閉鎖未終了
 				If Pos1 = 0 And Pos2 <> 0 Or Pos1 <> 0 And Pos2 <> 0 And Pos2 < Pos1 Then
 					St = StrCut(St, 1, Pos2 + 1)
+					Pos1 = InStr(1, St, "/*")
 					Remain = Remain + 1
 				End If
 				'開始未終了
@@ -717,7 +718,6 @@ Exit_Get_StrEnclose:
 					Ofst = Len(Txt) - Ofst + 1
 					Exit Do
 				End If
-				Ofst = Ofst + 1
 			Loop
 		End If
 
@@ -984,8 +984,8 @@ Exit_Get_StrEnclose:
 			P2 = Len(Txt) + 1
 		Else
 			P2 = InStr(P1 + 1, Txt, MesFinal)
-			P2 = P2 + IIf(FlgDel, Len(MesFinal), 0)
 			If P2 = 0 Then Return ""
+			P2 = P2 + IIf(FlgDel, Len(MesFinal), 0)
 		End If
 
 		' With FlgDel the markers are removed along with the text between them. Ofst is left at
@@ -1010,13 +1010,13 @@ Exit_Get_StrEnclose:
 			If FlgDel Then P1 = Ofst Else P1 = Ofst + Len(MesStart)
 		End If
 		If MesFinal = "" Then
-			P2 = Len(Txt) - 1
+			P2 = Len(Txt) + 1
 		Else
 			P2 = InStr(P1 + 1, Txt, MesFinal)
-			If FlgDel Then P2 = P2 + Len(MesFinal)
 			If P2 = 0 Then
 				Return ""
 			End If
+			If FlgDel Then P2 = P2 + Len(MesFinal)
 		End If
 
 		' Text before the incoming Ofst is not part of the result.

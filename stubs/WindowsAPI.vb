@@ -90,8 +90,9 @@ Module WindowsAPI
 		Return CopyOut(Reflection.Assembly.GetEntryAssembly().Location, lpFileName, nSize)
 	End Function
 
-	REM There are no 8.3 names here: the short name is the path itself.
+	REM There are no 8.3 names here: the short name is the path itself. A path that does not exist fails (0).
 	Public Function GetShortPathNameA(ByVal lpszLongPath As String, ByRef lpszShortPath As String, ByVal cchBuffer As Integer) As Integer
+		If Not File.Exists(lpszLongPath) AndAlso Not Directory.Exists(lpszLongPath) Then Return 0
 		Return CopyOut(lpszLongPath, lpszShortPath, cchBuffer)
 	End Function
 
