@@ -2,9 +2,9 @@ Imports System.Windows.Forms
 
 Module MyDialog
     ''' <summary>
-    ''' Returns the chosen path, or "" when the dialog returns Cancel. IDir is written back only
-    ''' after a non-Cancel result, so the caller can pass the same variable on the next call. FlgExt
-    ''' False allows names of files that do not exist yet.
+    ''' Returns the chosen path, or "" when the dialog returns Cancel. IDir gets the chosen file's
+    ''' folder only after a non-Cancel result, so the caller can pass the same variable on the next
+    ''' call. FlgExt False allows names of files that do not exist yet.
     ''' </summary>
     Public Function OpenFile(Obj As OpenFileDialog, Optional Filter As String = "", _
                              Optional ByRef IDir As String = "", _

@@ -181,10 +181,10 @@ Module MyWeb
 						' on the line below. When Base ends with "/", the first cut only drops that
 						' slash, so N "../" climb N folders.
 						Do While Left(Wrk, 3) = "../"
-							S = Left(S, InStrRev(S, "/") - 1)
+							S = Left(S, Math.Max(InStrRev(S, "/") - 1, 0))
 							Wrk = Right(Wrk, Len(Wrk) - 3)
 						Loop
-						Wrk = Left(S, InStrRev(S, "/") - 1) & "/" & CStr(IIf(Left(Wrk, 1) <> "/", Wrk, Right(Wrk, Len(Wrk) - 1)))
+						Wrk = Left(S, Math.Max(InStrRev(S, "/") - 1, 0)) & "/" & CStr(IIf(Left(Wrk, 1) <> "/", Wrk, Right(Wrk, Len(Wrk) - 1)))
 					End If
 				End If
 			End If
