@@ -391,15 +391,13 @@ Module MyForm
     End Function
 
     Public Function Font_CheckUsable(FontName As String) As Boolean
-        Dim FontsC As New Drawing.Text.InstalledFontCollection
-
         ' The cache is filled only once, so fonts installed later are not seen.
         If IsNothing(FontNameCache) Then
+            Dim FontsC As New Drawing.Text.InstalledFontCollection
             For Each fm As Drawing.FontFamily In FontsC.Families
                 AddStr(FontNameCache, fm.Name)
             Next
         End If
-        FontsC.Dispose()
 
         For i As Integer = 0 To UBound(FontNameCache)
             If FontName = FontNameCache(i) Then Return True
