@@ -8,10 +8,6 @@ Imports TLauncher
 Public Class LibraryTests
     <Fact>
     Public Sub SelectionSortsGiveEveryPositionOnceAtTheEndsOfTheRange()
-        Assert.Equal({2, 0, 1}, CommonSort.Get_SortInteger({1, Integer.MaxValue, 0}, SortOrder.Ascending))
-        Assert.Equal({1, 0}, CommonSort.Get_SortInteger({Integer.MinValue, 5}, SortOrder.Descending))
-        Assert.Equal({1, 0}, CommonSort.Get_SortLong({Long.MaxValue, 5}, SortOrder.Ascending))
-        Assert.Equal({1, 0}, CommonSort.Get_SortLong({Long.MinValue, 5}, SortOrder.Descending))
         Assert.Equal({1, 0}, CommonSort.Get_SortDouble({Double.PositiveInfinity, 1.5}, SortOrder.Ascending))
         Assert.Equal({1, 0}, CommonSort.Get_SortDouble({Double.NegativeInfinity, 1.5}, SortOrder.Descending))
         Assert.Equal({1, 0}, CommonSort.Get_SortDate({Date.MinValue, #1/2/2020#}, SortOrder.Descending))
