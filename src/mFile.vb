@@ -301,13 +301,13 @@ Public Function OpenRead(Optional ByVal FileName As String = "" _
 		Case ENUM_FILE_TYPE.TEXT
 			FileOpen(T, FileName, OpenMode.Input, OpenAccess.Read)
 			Seek(T, 1)
-			Dim Counter As Integer, TMP As String
+			Dim Counter As Integer
 			For Counter = 0 To Ofst - 1
-				TMP = LineInput(T)
+				LineInput(T)
 			Next
 	End Select
 
-	Return CInt(T)
+	Return T
 
 ErrorHandler:
 	Return ErrorHandler_FileOpen(FileName)
@@ -334,7 +334,7 @@ Public Function OpenWrite(Optional ByRef FileName As String = "" _
 			FileOpen(T, FileName, OpenMode.Output, OpenAccess.Write)
 	End Select
 
-	Return CInt(T)
+	Return T
 
 ErrorHandler:
 	'ファイルを開く処理でエラー発生
@@ -352,7 +352,7 @@ Public Function OpenAppend(Optional ByRef FileName As String = "") As Integer
 
 	FileOpen(T, FileName, OpenMode.Append, OpenAccess.Write)
 
-	Return CInt(T)
+	Return T
 
 ErrorHandler:
 	'ファイルを開く処理でエラー発生
@@ -463,10 +463,8 @@ Public Function OpenReadString(Optional ByRef FileName As String = "" _
 
 	End If
 
-	Dim Buff2(0) As Integer
-	Buff2(0) = (File)
 	'ファイルクローズ
-	FileClose(Buff2)
+	FileClose(File)
 
 	Return Buff
 End Function
@@ -496,9 +494,7 @@ Public Function OpenReadToken(Optional ByRef FileName As String = "" _
 			I += 1
 		End If
 	End While
-	Dim Buff(0) As Integer
-	Buff(0) = (File)
-	FileClose(Buff)
+	FileClose(File)
 	Return RetVal
 End Function
 
@@ -679,9 +675,7 @@ Public Sub MakeFolderAuto(ByRef FileName As String, ByRef RootFolder As String)
 				'ファイルオープン後、ファイルクローズ
 				File1 = OpenWrite(TMP3, ENUM_FILE_TYPE.TEXT)
 				PrintLine(File1, "ElementDummy..")
-				Dim Buff1(0) As Integer
-				Buff1(0) = (File1)
-				FileClose(Buff1)
+				FileClose(File1)
 			Else
 
 				'フォルダの作成
@@ -692,10 +686,8 @@ Public Sub MakeFolderAuto(ByRef FileName As String, ByRef RootFolder As String)
 		End If
 	Loop
 
-	Dim Buff2(0) As Integer
-	Buff2(0) = (File)
 	'ファイルクローズ
-	FileClose(Buff2)
+	FileClose(File)
 
 End Sub
 
@@ -727,9 +719,7 @@ End Function
 ' ファイル名に使えない文字があると削除する
 '==============================================================================
 Public Function GetRightFileName(ByVal FileName As String) As String
-	Dim TMP As String
-	TMP = Banishies(FileName, "\,/,:,*,?,"",<,>,|,", ",")
-	Return TMP
+	Return Banishies(FileName, "\,/,:,*,?,"",<,>,|,", ",")
 End Function
 
 '==============================================================================
@@ -764,9 +754,7 @@ End Sub
 Public Sub MakeNullFile(ByRef FileName As String)
 	Dim File As Integer
 	File = OpenWrite(FileName, ENUM_FILE_TYPE.BINARY)
-	Dim Buff(0) As Integer
-	Buff(0) = (File)
-	FileClose(Buff)
+	FileClose(File)
 End Sub
 
 '======================================================================================
