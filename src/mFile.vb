@@ -90,7 +90,7 @@ End Structure
 '==============================================================================
 '　モジュール内変数宣言
 '==============================================================================
-Private m_Object As Form      'ファイルダイアログを表示するのに必要
+Private m_OwnerForm As Form      'ファイルダイアログを表示するのに必要
 											'ファイル関係の関数をコールしたフォームを代入する
 Private m_FileName As String  '最後に操作したファイル名
 
@@ -105,7 +105,7 @@ Private m_FileName As String  '最後に操作したファイル名
 ' フォーム設定
 '----------------------------
 Public Sub File_SetForm(ByVal Frm As Form)
-	m_Object = Frm
+	m_OwnerForm = Frm
 End Sub
 
 '----------------------------
@@ -142,7 +142,7 @@ Public Sub File_Move(ByRef file_a As String, ByRef file_b As String _
 	Dim ret As Integer, lpFileOp As SHFILEOPSTRUCT
 
 	With lpFileOp
-		.hwnd = m_Object.Handle.ToInt32()
+		.hwnd = m_OwnerForm.Handle.ToInt32()
 		.wFunc = FO_MOVE
 		.pFrom = file_a & vbNullChar
 		.pTo = file_b & vbNullChar
@@ -165,7 +165,7 @@ Public Sub File_Delete(ByRef file_a As String _
 	Dim ret As Integer, lpFileOp As SHFILEOPSTRUCT
 
 	With lpFileOp
-		.hwnd = m_Object.Handle.ToInt32()
+		.hwnd = m_OwnerForm.Handle.ToInt32()
 		.wFunc = FO_DELETE
 		.pFrom = file_a & vbNullChar
 		.fFlags = CType(Flags, Short)
@@ -186,7 +186,7 @@ Public Sub File_Rename(ByRef file_a As String, _
 	Dim ret As Integer, lpFileOp As SHFILEOPSTRUCT
 
 	With lpFileOp
-		.hwnd = m_Object.Handle.ToInt32()
+		.hwnd = m_OwnerForm.Handle.ToInt32()
 		.wFunc = FO_RENAME
 		.pFrom = file_a & vbNullChar
 		.pTo = file_b & vbNullChar
@@ -215,26 +215,26 @@ Public Function GetApplicationFolder(ByVal Nam As String) As String
 	Select Case Nam
 		Case "IE", "InternetExplorer"
 			sKey = "SOFTWARE\Microsoft\Windows\CurrentVersion\App Paths\IEXPLORE.EXE"
-			sVal = RegistryGet_SZ(-2147483646, sKey, "Path", False)
+			sVal = RegistryGet_SZ(&H80000002, sKey, "Path", False)
 			If Right(sVal, 1) = ";" Then sVal = Left(sVal, Len(sVal) - 1)
 			Return sVal
 
 		Case "FF", "FireFox"
 			sKey = "SOFTWARE\Mozilla\Mozilla Firefox"
-			sSub = RegistryGet_SZ(-2147483646, sKey, "CurrentVersion", False)
-			subKeys = Registry_GetSubKeyList(-2147483646, sKey)
+			sSub = RegistryGet_SZ(&H80000002, sKey, "CurrentVersion", False)
+			subKeys = Registry_GetSubKeyList(&H80000002, sKey)
 			If IsNothing(subKeys) Then Return ""
 			If Array.IndexOf(subKeys, sSub) = -1 Then Return ""
 			sKey += "\" & sSub & "\Main"
-			sVal = RegistryGet_SZ(-2147483646, sKey, "Install Directory", False)
+			sVal = RegistryGet_SZ(&H80000002, sKey, "Install Directory", False)
 			Return sVal
 
 		Case "OP", "Opera"
 			sKey = "Software\Opera Software"
-			sVal = RegistryGet_SZ(-2147483647, sKey, "Last CommandLine", False)
-			If sVal = "" Then sVal = RegistryGet_SZ(-2147483647, sKey, "Last Stable Install Path", False)
-			If sVal = "" Then sVal = RegistryGet_SZ(-2147483647, sKey, "Last CommandLine v2", False)
-			If sVal = "" Then sVal = RegistryGet_SZ(-2147483647, sKey, "Last Install Path", False)
+			sVal = RegistryGet_SZ(&H80000001, sKey, "Last CommandLine", False)
+			If sVal = "" Then sVal = RegistryGet_SZ(&H80000001, sKey, "Last Stable Install Path", False)
+			If sVal = "" Then sVal = RegistryGet_SZ(&H80000001, sKey, "Last CommandLine v2", False)
+			If sVal = "" Then sVal = RegistryGet_SZ(&H80000001, sKey, "Last Install Path", False)
 			Return Path(sVal)
 
 		Case "GC", "Chrome", "GoogleChrome"
@@ -243,32 +243,32 @@ Public Function GetApplicationFolder(ByVal Nam As String) As String
 
 		Case "LS ", "LunaScape"
 			sKey = "SOFTWARE\Lunascape Corporation\Lunascape5"
-			sVal = RegistryGet_SZ(-2147483646, sKey, "", False)
+			sVal = RegistryGet_SZ(&H80000002, sKey, "", False)
 			Return sVal
 
 		Case "AF ", "AmazingFree"
 			sKey = "SOFTWARE\TorviRio\AmazingFree"
-			sVal = RegistryGet_SZ(-2147483646, sKey, "Path", False)
+			sVal = RegistryGet_SZ(&H80000002, sKey, "Path", False)
 			Return sVal
 
 		Case "AFI", "AmazingFreeInternational"
 			sKey = "SOFTWARE\TorviRio\AmazingFreeINTERNATIONAL"
-			sVal = RegistryGet_SZ(-2147483646, sKey, "Path", False)
+			sVal = RegistryGet_SZ(&H80000002, sKey, "Path", False)
 			Return sVal
 
 		Case "SDD", "ShopDingDong"
 			sKey = "SOFTWARE\TorviRio\ShopDingDong"
-			sVal = RegistryGet_SZ(-2147483646, sKey, "Path", False)
+			sVal = RegistryGet_SZ(&H80000002, sKey, "Path", False)
 			Return sVal
 
 		Case "ACF", "AuctionFetish"
 			sKey = "SOFTWARE\TorviRio\AuctionFetish"
-			sVal = RegistryGet_SZ(-2147483646, sKey, "Path", False)
+			sVal = RegistryGet_SZ(&H80000002, sKey, "Path", False)
 			Return sVal
 
 		Case "RF ", "RakishFree"
 			sKey = "SOFTWARE\TorviRio\RakishFree"
-			sVal = RegistryGet_SZ(-2147483646, sKey, "Path", False)
+			sVal = RegistryGet_SZ(&H80000002, sKey, "Path", False)
 			Return sVal
 
 		Case Else
@@ -394,32 +394,32 @@ End Function
 '
 '==============================================================================
 
-Public Function ReadFileGet_Byte(ByVal file_0 As Integer, ByVal Data() As Byte) As Byte()
-	FileGet(file_0, Data)
+Public Function ReadFileGet_Byte(ByVal FileNumber As Integer, ByVal Data() As Byte) As Byte()
+	FileGet(FileNumber, Data)
 	Return Data
 End Function
 
 
-Public Function ReadFileGet_Integer(ByVal file_0 As Integer, ByVal Data() As Integer) As Integer()
-	FileGet(file_0, Data)
+Public Function ReadFileGet_Integer(ByVal FileNumber As Integer, ByVal Data() As Integer) As Integer()
+	FileGet(FileNumber, Data)
 	Return Data
 End Function
 
 
-Public Function ReadFileGet_Long(ByVal file_0 As Integer, ByVal Data() As Long) As Long()
-	FileGet(file_0, Data)
+Public Function ReadFileGet_Long(ByVal FileNumber As Integer, ByVal Data() As Long) As Long()
+	FileGet(FileNumber, Data)
 	Return Data
 End Function
 
 
-Public Function ReadFileGet_Decimal(ByVal file_0 As Integer, ByVal Data() As Decimal) As Decimal()
-	FileGet(file_0, Data)
+Public Function ReadFileGet_Decimal(ByVal FileNumber As Integer, ByVal Data() As Decimal) As Decimal()
+	FileGet(FileNumber, Data)
 	Return Data
 End Function
 
 
-Public Function ReadFileGet_String(ByVal file_0 As Integer, ByVal Data() As String) As String()
-	FileGet(file_0, Data)
+Public Function ReadFileGet_String(ByVal FileNumber As Integer, ByVal Data() As String) As String()
+	FileGet(FileNumber, Data)
 	Return Data
 End Function
 
@@ -910,12 +910,12 @@ End Property
 '==============================================================================
 '　モジュール内変数
 '==============================================================================
-Public Property Object_Renamed() As Form
+Public Property OwnerForm() As Form
 	Get
-		Return m_Object
+		Return m_OwnerForm
 	End Get
 	Set(ByVal value As Form)
-		m_Object = value
+		m_OwnerForm = value
 	End Set
 End Property
 End Module
