@@ -66,7 +66,7 @@ Public Class FormMain
 
         TabS.ItemSize = New Size(TabS.ClientRectangle.Width \ 5 - 1, TabS.ItemSize.Height)
 
-        Call WebMain.Navigate("http://www.tradelauncher.example/TlVersion/TradeLauncher_" & Application.ProductVersion.ToString().Replace(".", "").PadLeft(4, "0"c) & ".htm")
+        Call WebMain.Navigate("http://www.tradelauncher.example/TlVersion/TradeLauncher_" & Application.ProductVersion.Replace(".", "").PadLeft(4, "0"c) & ".htm")
 
         SystemFont = MyForm.ChoiceSystemFont(False)
         Call MyForm.Font_ChangeAll(Me, SystemFont)

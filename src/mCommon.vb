@@ -38,7 +38,7 @@ Module mCommon
 #Region "基本関数"
 	REM *	バージョン情報を得る
 	Public Function Get_Version() As String
-		Return Application.ProductVersion.ToString
+		Return Application.ProductVersion
 	End Function
 
 	REM *	実行ファイルのバージョン情報を得る
@@ -423,7 +423,7 @@ Module mCommon
 		Number = -1
 		For i = 0 To UBound(p)
 			r = InStr(Ofst, ss, p(i))
-			If r <> 0 And CBool(r < iMin) Then
+			If r <> 0 And r < iMin Then
 				iMin = r
 				Length = Len(p(i))
 				Number = i
@@ -608,7 +608,7 @@ Module mCommon
 		Dim wf As String
 		Dim dum() As String
 
-		wf = Application.ProductVersion.ToString
+		wf = Application.ProductVersion
 
 		dum = mStr.Get_Token(wf, ".", False, False, True, False, "(", ")", 1)
 		Return dum(0) & "." & dum(1) & dum(2)
@@ -645,9 +645,9 @@ Module mCommon
 			Return List_A
 		End If
 
-		Buf = List_A		: ip = (CInt(UBound(Buf)) + 1)
-		ReDim Preserve Buf(ip + CInt(UBound(List_B)))
-		For ic = 0 To CInt(UBound(List_B))
+		Buf = List_A		: ip = UBound(Buf) + 1
+		ReDim Preserve Buf(ip + UBound(List_B))
+		For ic = 0 To UBound(List_B)
 			Buf(ip + ic) = List_B(ic)
 		Next
 		Return Buf
@@ -737,7 +737,7 @@ Module mCommon
 	REM * [I]Reed    : 桁数
 	REM * RETURN     : 進数変換した文字列
 	Public Function Get_ReedHex(ByVal Num As Object, Optional ByVal MesFill As String = "0", Optional ByVal Reed As Integer = 4) As String
-		Return CStr(Right(New String(MesFill.Chars(0), Reed - 1) & Trim(Hex(Num)), Reed))
+		Return Right(New String(MesFill.Chars(0), Reed - 1) & Trim(Hex(Num)), Reed)
 	End Function
 
 	REM *	スペースやTABを数える
@@ -745,14 +745,12 @@ Module mCommon
 	REM * RETURN : 数
 	Public Function Get_Indent(ByVal St As String, Optional ByVal IndChr As String = vbTab) As Integer
 		Dim w As Integer
-		Dim i As Integer
 
 		For w = 0 To Len(St) - 1
 			If Mid(St, w + 1, 1) <> IndChr Then Exit For
 		Next
-		i = w
 
-		Return i
+		Return w
 	End Function
 
 	REM *	ＵＲＬエンコード
@@ -817,9 +815,8 @@ Module mCommon
 		Dim RetStr, Buf As String
 		Dim Ret As Integer
 
-		Buf = (New String(Chr(0), 255))
-		Dim iP As IntPtr = IntPtr.Zero
-		Ret = WindowsAPI.GetModuleFileName(iP.ToInt32(), Buf, 255)
+		Buf = New String(Chr(0), 255)
+		Ret = WindowsAPI.GetModuleFileName(0, Buf, 255)
 		RetStr = Left(Buf, Ret)
 		If UCase(Right(RetStr, 10)) = "DEVENV.EXE" Then
 			Return True

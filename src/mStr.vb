@@ -1052,8 +1052,7 @@ Exit_Get_StrEnclose:
 
 	Public Function LenB(ByVal str As String) As Integer
 		' Code page 932 is Shift-JIS: half-width characters count 1 byte, full-width 2.
-		Dim field_len As Integer = System.Text.Encoding.GetEncoding(932).GetByteCount(str)
-		Return field_len
+		Return System.Text.Encoding.GetEncoding(932).GetByteCount(str)
 	End Function
 
 End Module
