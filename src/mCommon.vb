@@ -113,11 +113,11 @@ Module mCommon
 		Major = Environment.OSVersion.Version.Major
 		Minor = Environment.OSVersion.Version.Minor
 
-		Dim dwVerSg As Integer = PltFrm.ToString & Format(Major, "00") & Format(Minor, "0000")
+		Dim VerNum As Integer = PltFrm.ToString & Format(Major, "00") & Format(Minor, "0000")
 
 		Dim Txt As String
 
-		Select Case dwVerSg
+		Select Case VerNum
 			Case Is < 1040000
 				Txt = "Windows 3.1"
 				'Platform.Win32sは、Windows 3.1のwin32s拡張機能がインストールされた
@@ -149,8 +149,8 @@ Module mCommon
 				Txt = "Windows Unknown"
 		End Select
 
-		Dim fdf As String = Environment.OSVersion.ServicePack
-		Txt &= IIf(fdf = "", "", " " & fdf).ToString
+		Dim ServicePack As String = Environment.OSVersion.ServicePack
+		Txt &= IIf(ServicePack = "", "", " " & ServicePack).ToString
 
 		Return Txt
 	End Function
@@ -538,20 +538,20 @@ Module mCommon
 	REM * RETURN       : ミリ秒差
 	Public Function Get_TimerMinute(ByVal StartTime As Integer, Optional ByRef PastHour As Integer = 0, Optional ByRef PastMinute As Integer = 0, Optional ByRef PastSecond As Integer = 0) As Integer
 		Dim res As Integer
-		Dim ab As Long
+		Dim Elapsed As Long
 
-		ab = WindowsAPI.timeGetTime - StartTime
-		res = ab
-		PastHour = ab \ (60 * 60 * 1000)
-		PastMinute = ab \ (60 * 1000)
-		PastSecond = ab \ 1000
+		Elapsed = WindowsAPI.timeGetTime - StartTime
+		res = Elapsed
+		PastHour = Elapsed \ (60 * 60 * 1000)
+		PastMinute = Elapsed \ (60 * 1000)
+		PastSecond = Elapsed \ 1000
 
 		Return res
 	End Function
 
 	REM *	タイマーの値を時分秒に変換する
 	Public Function Get_TimerString() As String
-		Dim dummy As String = ""
+		Dim Txt As String = ""
 
 		Dim dd As Integer = WindowsAPI.GetTickCount - StartTimer
 		Dim hh As Integer = Int(dd / (60 * 60 * 1000))
@@ -562,12 +562,12 @@ Module mCommon
 		dd = dd - (ss * 1000)
 		Dim SSS As Integer = dd
 
-		If 0 < hh Then dummy = Trim(hh.ToString) & " 時間 "
-		If 0 < mm Then dummy = dummy & Trim(mm.ToString) & " 分 "
-		If 0 < ss Then dummy = dummy & Trim(ss.ToString) & " 秒 "
-		If 0 < SSS Then dummy = dummy & Trim(SSS.ToString)
+		If 0 < hh Then Txt = Trim(hh.ToString) & " 時間 "
+		If 0 < mm Then Txt = Txt & Trim(mm.ToString) & " 分 "
+		If 0 < ss Then Txt = Txt & Trim(ss.ToString) & " 秒 "
+		If 0 < SSS Then Txt = Txt & Trim(SSS.ToString)
 
-		Return dummy
+		Return Txt
 	End Function
 
 	REM *	ＲＦＣの時刻からDateを返す
@@ -605,13 +605,13 @@ Module mCommon
 	REM *	例１：Setup,Install,
 	REM *	例２：リフレッシュ処理,
 	Public Function Application_GetVersion() As String
-		Dim wf As String
-		Dim dum() As String
+		Dim Ver As String
+		Dim Parts() As String
 
-		wf = Application.ProductVersion
+		Ver = Application.ProductVersion
 
-		dum = mStr.Get_Token(wf, ".", False, False, True, False, "(", ")", 1)
-		Return dum(0) & "." & dum(1) & dum(2)
+		Parts = mStr.Get_Token(Ver, ".", False, False, True, False, "(", ")", 1)
+		Return Parts(0) & "." & Parts(1) & Parts(2)
 	End Function
 #End Region
 
