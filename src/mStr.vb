@@ -90,7 +90,7 @@ Module mStr
 
 		Dim FlgPrv As Boolean
 		Dim Lchr As String
-		Dim EndLumpNo As Integer
+		Dim OpenNo As Integer
 
 		'処理 --------------
 		For Ix = 0 To Len(Dlm) - 1
@@ -126,10 +126,10 @@ Go_Token:
 
 		Else	 '-----------------------------------------------------
 
-			Dim PrevKanaPos As Long
-			Dim Py As Integer
-			Dim FlgFdl As String
-			Dim LumpPos As String
+			Dim LumpDepth As Long
+			Dim CloseNo As Integer
+			Dim LumpOpen As String
+			Dim LumpClose As String
 
 			Dim NowOfst As Integer
 			NowOfst = Offset
@@ -142,27 +142,27 @@ Go_Token:
 			If InStr(1, Dlm, Left(St, 1)) Then FlgPrv = True Else FlgPrv = False	'状態初期化
 			Do While NowOfst <= Len(St)
 				Lchr = Mid(St, NowOfst, 1)
-				EndLumpNo = InStr(1, Lump_As, Mid(St, NowOfst, 1))
-				If EndLumpNo Then
-					PrevKanaPos = PrevKanaPos + 1
-					FlgFdl = Mid(Lump_As, EndLumpNo, 1)
-					LumpPos = Mid(Lump_Bs, EndLumpNo, 1)
+				OpenNo = InStr(1, Lump_As, Mid(St, NowOfst, 1))
+				If OpenNo Then
+					LumpDepth = LumpDepth + 1
+					LumpOpen = Mid(Lump_As, OpenNo, 1)
+					LumpClose = Mid(Lump_Bs, OpenNo, 1)
 					' An enclosing character that is also a delimiter starts a grouped run only
 					' when already nested (depth above 1). Otherwise it falls through and is
 					' handled as a delimiter.
-					If InStr(1, Dlm, FlgFdl) = 0 Or 1 < PrevKanaPos Then	' 囲み文字 終了条件
+					If InStr(1, Dlm, LumpOpen) = 0 Or 1 < LumpDepth Then	' 囲み文字 終了条件
 						If FlgPrv = True Then I = I + 1 : FlgPrv = False	' 連続区切りの時、1つとみなす
 						If I < 0 Then I = 0		 ' 1つ目に区切りがあった場合
 						St_Arr(I) = St_Arr(I) & Lchr
 						NowOfst = NowOfst + 1
 						Do While NowOfst <= Len(St)
 							Lchr = Mid(St, NowOfst, 1)
-							If Lchr = FlgFdl Then PrevKanaPos = PrevKanaPos + 1
+							If Lchr = LumpOpen Then LumpDepth = LumpDepth + 1
 							' When the opening and closing characters are the same, as with a
 							' quote, the closer resets the depth to 0 instead of counting down.
-							If Lchr = LumpPos Then PrevKanaPos = IIf(FlgFdl = LumpPos, 0, PrevKanaPos - 1)
+							If Lchr = LumpClose Then LumpDepth = IIf(LumpOpen = LumpClose, 0, LumpDepth - 1)
 							St_Arr(I) = St_Arr(I) & Lchr
-							If (InStr(1, Dlm, FlgFdl) <> 0 And PrevKanaPos <= 1) Or PrevKanaPos = 0 Then Exit Do
+							If (InStr(1, Dlm, LumpOpen) <> 0 And LumpDepth <= 1) Or LumpDepth = 0 Then Exit Do
 							NowOfst = NowOfst + 1
 						Loop
 						GoTo Go_Token1
@@ -170,8 +170,8 @@ Go_Token:
 				End If
 				'-----------------------------------------
 				'2007/01/22 '
-				Py = InStr(1, Lump_Bs, Mid(St, NowOfst, 1))
-				If Py Then PrevKanaPos = PrevKanaPos - 1
+				CloseNo = InStr(1, Lump_Bs, Mid(St, NowOfst, 1))
+				If CloseNo Then LumpDepth = LumpDepth - 1
 
 				' 状態明細 要素区切り文字|連続区切り文字|次区切り有状態|要素連結処理色々 ----------------
 				If InStr(1, Dlm, Lchr) Then	'区切り検出
@@ -278,7 +278,7 @@ Go_Token1:
 		'【制限】	処理内容：~Splitでは'0x815C'し、Transnotationは『０』となるが、半角小かな『ｯ』は『0x8140』
 		' 
 		'---------------------------------------------------------------------
-		Dim I, J, CurrOffset, Maxmemory As Integer
+		Dim I, J, CurrOffset, K As Integer
 		Dim Sv_Arr() As String = Nothing
 		Dim Sp_Arr() As String
 
@@ -295,8 +295,8 @@ Go_Token1:
 				If St_Arr(J) <> "" Then
 					Sp_Arr = Split(St_Arr(J), Mid(Dlm, I + 1, 1))
 					ReDim Preserve Sv_Arr(CurrOffset + UBound(Sp_Arr))
-					For Maxmemory = 0 To UBound(Sp_Arr)
-						Sv_Arr(CurrOffset + Maxmemory) = Sp_Arr(Maxmemory)
+					For K = 0 To UBound(Sp_Arr)
+						Sv_Arr(CurrOffset + K) = Sp_Arr(K)
 					Next
 					CurrOffset = UBound(Sv_Arr) + 1
 				End If
@@ -360,20 +360,20 @@ Go_Token1:
 
 	Public Function RemoveNotNumeric(ByVal Txt As String) As String
 		Dim chr As String
-		Dim Juf As String
+		Dim Work As String
 		Dim I As Integer
 
-		Juf = ""
+		Work = ""
 		For I = 0 To Len(Txt) - 1
 			chr = Mid(Txt, I + 1, 1)
 			If InStr(1, "0123456789.,", chr) Then		'数字
-				Juf = Juf & chr
-			ElseIf InStr(1, "+-", chr) <> 0 And Len(Juf) = 0 Then	'数字は符号付き
-				Juf = Juf & chr
+				Work = Work & chr
+			ElseIf InStr(1, "+-", chr) <> 0 And Len(Work) = 0 Then	'数字は符号付き
+				Work = Work & chr
 			End If
 		Next
 
-		RemoveNotNumeric = Juf
+		RemoveNotNumeric = Work
 
 	End Function
 
@@ -386,21 +386,21 @@ Go_Token1:
 		'	String	LfCode：改行コード
 		'【返却】	String	取得行
 		'-----------------------------------------------------------------------
-		Dim Dummy, Pos As Integer
+		Dim Top, Pos As Integer
 
 		If FlgBak = True Then
 			Select Case LfCode
 				Case vbCrLf
 					' Searches the reversed text, so the hit is the last LF before Ofst; it is
 					' mapped back to the forward position just after it.
-					Dummy = Len(Txt) - InStr(Len(Txt) - Ofst + 1, StrReverse(Txt), vbLf) + 2
+					Top = Len(Txt) - InStr(Len(Txt) - Ofst + 1, StrReverse(Txt), vbLf) + 2
 				Case vbLf
-					Dummy = Len(Txt) - InStr(Len(Txt) - Ofst + 1, StrReverse(Txt), vbLf) + 2
+					Top = Len(Txt) - InStr(Len(Txt) - Ofst + 1, StrReverse(Txt), vbLf) + 2
 				Case Else
-					Dummy = Ofst
+					Top = Ofst
 			End Select
-			If Dummy <= Ofst Then
-				Ofst = Dummy
+			If Top <= Ofst Then
+				Ofst = Top
 			Else
 				Ofst = 1
 			End If
@@ -642,11 +642,11 @@ Exit_Get_StrEnclose:
 
 	Public Function StrErase(ByVal St As String, ByVal List As String) As String
 		Dim I As Integer
-		Dim Fax() As String
+		Dim StrList() As String
 
-		Fax = Split(List, ",")
-		For I = 0 To UBound(Fax)
-			St = Replace(St, Fax(I), "")
+		StrList = Split(List, ",")
+		For I = 0 To UBound(StrList)
+			St = Replace(St, StrList(I), "")
 		Next
 
 		StrErase = St
@@ -689,29 +689,29 @@ Exit_Get_StrEnclose:
 		' mapped back. Returns 0 when the character is not listed or has no partner.
 		Dim Lump_As As String = "<>[]{}()""""「」『』［］｛｝（）"
 		Dim TagType As Integer
-		Dim StTagang As String
+		Dim Ch As String
 
-		StTagang = Mid(Txt, Ofst, 1)	'初期設定
-		If InStr(1, Lump_As, StTagang) = 0 Then Return 0
-		If InStr(1, "<{([""「『［｛（", StTagang) Then ' 先行検索
-			Find_Str = Mid(Lump_As, InStr(1, Lump_As, StTagang) + 1, 1)
+		Ch = Mid(Txt, Ofst, 1)	'初期設定
+		If InStr(1, Lump_As, Ch) = 0 Then Return 0
+		If InStr(1, "<{([""「『［｛（", Ch) Then ' 先行検索
+			Find_Str = Mid(Lump_As, InStr(1, Lump_As, Ch) + 1, 1)
 			Px = 1
 			Do
-				Ofst = InString(Ofst + 1, Txt, StTagang & "," & Find_Str, Ps, TagType)
+				Ofst = InString(Ofst + 1, Txt, Ch & "," & Find_Str, Ps, TagType)
 				If Ofst = 0 Then Return 0
-				If StTagang = Find_Str Then Exit Do	' 同じ件
+				If Ch = Find_Str Then Exit Do	' 同じ件
 				If TagType = 0 Then Px = Px + 1	' 同じ
 				If TagType = 1 Then Px = Px - 1	' 対方向
 			Loop Until Px = 0
 		Else ' 後攻検索
-			Find_Str = Mid(Lump_As, InStr(1, Lump_As, StTagang) - 1, 1)
+			Find_Str = Mid(Lump_As, InStr(1, Lump_As, Ch) - 1, 1)
 			Px = 1
 			Txt = StrReverse(Txt)
 			Ofst = Len(Txt) - Ofst + 1
 			Do
-				Ofst = InString(Ofst + 1, Txt, StTagang & "," & Find_Str, Ps, TagType)
+				Ofst = InString(Ofst + 1, Txt, Ch & "," & Find_Str, Ps, TagType)
 				If Ofst = 0 Then Return 0
-				If StTagang = Find_Str Then Exit Do
+				If Ch = Find_Str Then Exit Do
 				If TagType = 0 Then Px = Px + 1	' 同じ
 				If TagType = 1 Then Px = Px - 1	' 対方向
 				If Px = 0 Then
@@ -740,7 +740,7 @@ Exit_Get_StrEnclose:
 
 	Public Function PrintSplit(ByVal FileNumber As Integer, ByVal St As String, Optional ByVal Indent As String = "", Optional ByVal LimitTurn As Integer = 40, Optional ByVal FlgNxt As Boolean = True, Optional ByVal FlgKin As Boolean = False) As Long
 		Dim Ps As Integer
-		Dim Dummy As String
+		Dim LineText As String
 		Dim Rc As Long = 0
 
 		If St = "" Then
@@ -751,7 +751,7 @@ Exit_Get_StrEnclose:
 			While Ps <= Len(St)
 				' The first line gets Indent only when FlgNxt is set. The return value is the
 				' number of lines written.
-				Dummy = IIf(Ps <> 1 Or FlgNxt, Indent, "") & Mid(St, Ps, LimitTurn)
+				LineText = IIf(Ps <> 1 Or FlgNxt, Indent, "") & Mid(St, Ps, LimitTurn)
 				Ps = Ps + LimitTurn
 				' Punctuation and small kana that would begin the next line are pulled onto the
 				' current one, so lines may run past LimitTurn.
@@ -760,10 +760,10 @@ Exit_Get_StrEnclose:
 						If InStr(1, "、。」ーァィゥェォッャュョぁぃぅぇぉっゃゅょ！？・", Mid(St, Ps, 1)) = 0 Then
 							Exit For
 						End If
-						Dummy = Dummy & Mid(St, Ps, 1)
+						LineText = LineText & Mid(St, Ps, 1)
 					Next
 				End If
-				Print(FileNumber, Dummy)
+				Print(FileNumber, LineText)
 				Rc += 1
 			End While
 		End If
