@@ -111,57 +111,55 @@ Module MyWeb
 	Public Function WebBrowser_GetLinks(ByVal Html As String, Optional ByVal WildCard As String = "*.*", _
 								Optional ByVal Base As String = "", _
 								Optional ByVal FlgLnk As EnumWebLinkAbstract = 0) As String()
-		Dim Dmyl() As String = Nothing, Srt() As String = Nothing
-		Dim il As Integer, jl As Integer, Pos() As Integer, Src As String, HDir As String, Ofst As Integer
-		Dim Idx() As Integer, Href As String = Nothing, Wrk As String, D() As String, L As Integer, S As String
+		Dim RawLinks() As String = Nothing, Srt() As String = Nothing
+		Dim il As Integer, jl As Integer, Pos() As Integer, Attr As String, Ofst As Integer
+		Dim Idx() As Integer, Wrk As String, D() As String, L As Integer, S As String
 		Dim Rsl() As String = Nothing, Ret As String
 		Dim FlgLmt As Boolean
 
-		HDir = ""
+		Attr = ""
 		ReDim Pos(1)
-		Src = Html
-		Href = Base
 
 		Ofst = 1
-		While (Ofst < Len(Src))
+		While (Ofst < Len(Html))
 			FlgLmt = True
 
-			Pos(0) = InStr(Ofst, Src, "<a ")
-			Pos(1) = InStr(Ofst, Src, "<A ")
+			Pos(0) = InStr(Ofst, Html, "<a ")
+			Pos(1) = InStr(Ofst, Html, "<A ")
 
 			If Pos(0) = 0 And Pos(1) = 0 Then
 				FlgLmt = False
 			Else
 				If Pos(1) = 0 Or (Pos(0) <> 0 And Pos(0) < Pos(1)) Then
 					Ofst = Pos(0)
-					Ret = HtmlTagGet(Src, Ofst, "a", HDir)
+					Ret = HtmlTagGet(Html, Ofst, "a", Attr)
 				Else
 					Ofst = Pos(1)
-					Ret = HtmlTagGet(Src, Ofst, "A", HDir)
+					Ret = HtmlTagGet(Html, Ofst, "A", Attr)
 				End If
 
 				If IsNothing(Ret) Then
 					FlgLmt = False
 				Else
-					L = InString(1, HDir, "href="",HREF=""", 0, -1)
+					L = InString(1, Attr, "href="",HREF=""", 0, -1)
 					If L Then
-						Wrk = MidToken(1, HDir, "href=""", """")
-						If Wrk <> "" Then AddStr(Dmyl, Wrk)
+						Wrk = MidToken(1, Attr, "href=""", """")
+						If Wrk <> "" Then AddStr(RawLinks, Wrk)
 					Else
-						If HDir <> "" Then AddStr(Dmyl, HDir)
+						If Attr <> "" Then AddStr(RawLinks, Attr)
 					End If
 				End If
 			End If
 
 			If FlgLmt = False Then Exit While
 		End While
-		If IsNothing(Dmyl) Then
+		If IsNothing(RawLinks) Then
 			Return Rsl
 		End If
 
-		For il = 0 To UBound(Dmyl)
+		For il = 0 To UBound(RawLinks)
 			' Raw HTML attributes keep "&amp;", so it is decoded before comparing links.
-			Wrk = Replace(Dmyl(il), "&amp;", "&")
+			Wrk = Replace(RawLinks(il), "&amp;", "&")
 
 			' The added scheme makes the link count as absolute below.
 			If Left(Wrk, 3) = "www" Then
@@ -174,9 +172,9 @@ Module MyWeb
 					If InStr(1, Wrk, "../") = 0 Then
 						' Plain concatenation, so Base must end with "/". Example: Base "a/b/" and
 						' link "c.html" give "a/b/c.html".
-						Wrk = Href & Wrk
+						Wrk = Base & Wrk
 					Else
-						S = Href
+						S = Base
 						' Each leading "../" cuts S back to its last "/", and one more level is cut
 						' on the line below. When Base ends with "/", the first cut only drops that
 						' slash, so N "../" climb N folders.
@@ -252,21 +250,19 @@ Skip_AddAry:
 		If IsRel Then On Error GoTo Err_
 
 		Dim il As Integer
-		Dim ohnt As System.Windows.Forms.HtmlElement = Nothing
-		Dim ohntCnt As System.Windows.Forms.HtmlElementCollection
-		Dim ohtoDoc As System.Windows.Forms.HtmlDocument
+		Dim Elements As System.Windows.Forms.HtmlElementCollection
+		Dim Doc As System.Windows.Forms.HtmlDocument
 
 		With Obj
 			'// ドキュメント/Tag取得
-			ohtoDoc = .Document
-			ohnt = Nothing
+			Doc = .Document
 			WebBrowser_GetItem = -1
 
-			ohntCnt = ohtoDoc.All
-			For il = 0 To ohntCnt.Count - 1
+			Elements = Doc.All
+			For il = 0 To Elements.Count - 1
 				'// tag名のcheck
 				If SerTag <> "" Then
-					If Not (ohntCnt(il).TagName Like SerTag) Then
+					If Not (Elements(il).TagName Like SerTag) Then
 						GoTo Skip_FirstLoop
 					End If
 
@@ -286,16 +282,16 @@ Err_:
 	''' back to 8.
 	''' </summary>
 	Public Sub WebBrowser_GetModeIE()
-		Dim Dmy() As String = Nothing
-		Dim Major As Integer, Minor As Integer, Sv As Integer
-		Dim Agent As String
+		Dim Tokens() As String = Nothing
+		Dim Major As Integer, Minor As Integer, PltFrm As Integer
+		Dim Ver As String
 		Dim I As Integer
 
-		Agent = WebBrowser_GetVersionIE()
-		Agent = GeToken(Agent, ".", 0)
-		If Not IsNumeric(Agent) Then Agent = "8"
+		Ver = WebBrowser_GetVersionIE()
+		Ver = GeToken(Ver, ".", 0)
+		If Not IsNumeric(Ver) Then Ver = "8"
 
-		ModeIE = CInt(Agent)
+		ModeIE = CInt(Ver)
 
 		Select Case ModeIE
 			Case 6
@@ -314,26 +310,26 @@ Err_:
 				UserAgent = "Mozilla/4.0 (compatible; MSIE 8.0; Windows NT ###)"
 		End Select
 
-		Windows_GetVersion(Sv, Major, Minor)
+		Windows_GetVersion(PltFrm, Major, Minor)
 		' "###" becomes the Windows major.minor version.
 		UserAgent = Replace(UserAgent, "###", CStr(Major) & "." & CStr(Minor))
 
 		For I = 0 To 1
 			If I = 0 Then
-				Dmy = Registry_GetKeyList(&H80000002, _
+				Tokens = Registry_GetKeyList(&H80000002, _
 											"SOFTWARE\Microsoft\Windows\CurrentVersion\Internet Settings\User Agent\Post Platform")
 			End If
 
 			If I = 1 Then
-				Dmy = Registry_GetKeyList(&H80000002, _
+				Tokens = Registry_GetKeyList(&H80000002, _
 										"SOFTWARE\Microsoft\Windows\CurrentVersion\Internet Settings\5.0\User Agent\Post Platform")
 			End If
 
-			If Not IsNothing(Dmy) Then
+			If Not IsNothing(Tokens) Then
 				' Registry tokens are inserted before the closing ")". Example: "...; Windows NT
 				' x.y)" with token T becomes "...; Windows NT x.y; T)". Both keys are applied, so
 				' a token present under both is added twice.
-				UserAgent = Replace(UserAgent, ")", "; " & Join(Dmy, "; ") & ")")
+				UserAgent = Replace(UserAgent, ")", "; " & Join(Tokens, "; ") & ")")
 			End If
 		Next
 	End Sub
@@ -424,7 +420,7 @@ Err_:
 
 		If Nms.Count <= Idx Then Return Nothing
 
-		GetElementByName = CType(Nms.Item(Idx), System.Windows.Forms.HtmlElement)
+		GetElementByName = Nms.Item(Idx)
 	End Function
 
 	Public Function GetElementByNameWait(ByRef ObjDOC As System.Windows.Forms.HtmlDocument, ByVal Nam As String, _
@@ -688,7 +684,7 @@ Err_:
 	''' such tag exists or it never closes.
 	''' </summary>
 	Public Function HtmlTagGet(ByVal Txt As String, ByRef Ofst As Integer, ByVal Tag As String, Optional ByRef Pull As String = "") As String
-		Dim Cnt As Integer, Nst As Integer, Chr2 As String, Ntg As String, Cmp As String, Pos As Integer, Shift As Integer
+		Dim Nst As Integer, Ntg As String, Cmp As String, Pos As Integer, Shift As Integer
 
 		Pull = ""
 
@@ -706,7 +702,6 @@ Err_:
 					Tag = GeToken(Cmp, " ", 0)
 					Pull = Trim(Right(Cmp, Len(Cmp) - Len(Tag)))
 
-					Chr2 = "/" & Tag
 					' Points just past the ">", taking Cmp as the text between "<" and ">".
 					' Example: "<a x>" at Pos 1 gives Cmp "a x" of length 3, so Shift is 6.
 					Shift = Pos + Len(Cmp) + 2
@@ -752,7 +747,7 @@ Err_:
 	''' </summary>
 	Public Function XmlTagGet(ByVal Xml As String, ByVal Tag As String, Optional ByRef Ofs As Integer = 1, _
 									Optional ByVal Idx As Integer = 0, Optional ByVal Pull As String = "") As String
-		Dim P1 As Integer, P2 As Integer, ixm As Integer, St As String
+		Dim P1 As Integer, P2 As Integer, ixm As Integer
 
 		ixm = 0
 		Do
@@ -782,8 +777,7 @@ Err_:
 			' Length of "</Tag>" is Len(Tag) + 3.
 			Ofs = P2 + Len(Tag) + 3
 			If Idx = ixm Then
-				St = Mid(Xml, P1, P2 - P1)
-				Return St
+				Return Mid(Xml, P1, P2 - P1)
 			End If
 
 			ixm = ixm + 1
