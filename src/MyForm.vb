@@ -244,15 +244,15 @@ Module MyForm
     ''' </summary>
     Public Function FindWindowList(Optional ProcName As String = "", _
                                    Optional WindowText As String = "") As Integer()
-        Dim ProcID() As Integer = Nothing
+        Dim WndList() As Integer = Nothing
 
         For Each p As Process In Process.GetProcesses()
             If ProcName <> "" And Not p.ProcessName Like ProcName Then Continue For
             If WindowText <> "" And Not p.MainWindowTitle Like WindowText Then Continue For
-            AddInt(ProcID, CInt(p.MainWindowHandle))
+            AddInt(WndList, CInt(p.MainWindowHandle))
         Next
 
-        Return ProcID
+        Return WndList
     End Function
 
     ''' <summary>
@@ -263,7 +263,7 @@ Module MyForm
                                       Optional WindowText As String = "") As Integer()
         Dim hWnd As Integer
         Dim Flg As Boolean
-        Dim ProcID() As Integer = Nothing
+        Dim WndList() As Integer = Nothing
 
         hWnd = GetForegroundWindow
         Do While 0 < hWnd
@@ -271,11 +271,11 @@ Module MyForm
             Flg = True
             If ProcName <> "" And Not MyGetClassName(hWnd) Like ProcName Then Flg = False
             If WindowText <> "" And Not MyGetWindowText(hWnd) Like WindowText Then Flg = False
-            If Flg Then AddInt(ProcID, hWnd)
+            If Flg Then AddInt(WndList, hWnd)
             hWnd = GetWindow(hWnd, 2)
         Loop
 
-        Return ProcID
+        Return WndList
     End Function
 
     ''' <summary>
@@ -285,15 +285,15 @@ Module MyForm
                                            Optional WindowText As String = "", _
                                            Optional Limit As Long = 5000) As Integer()
         Dim T As Long
-        Dim ProcID() As Integer = Nothing
+        Dim WndList() As Integer = Nothing
 
         T = GetTickCount()
-        Do While IsNothing(ProcID)
-            ProcID = FindWindowListAPI(ProcName, WindowText)
+        Do While IsNothing(WndList)
+            WndList = FindWindowListAPI(ProcName, WindowText)
             If Limit <= GetTickCount - T Then Exit Do
         Loop
 
-        Return ProcID
+        Return WndList
     End Function
 
     Public Function MyGetClassName(hWnd As Integer) As String
