@@ -15,20 +15,17 @@ Public Class UPD
 
     Public Function DownloadUpd(ByVal addr As String, ByVal filename As String)
         Dim length As Integer = 0
-        Dim path As String = filename
-        Dim url As String = addr
         Dim sock As Stream = Nothing
         Dim fs As FileStream = Nothing
-        Dim block As Boolean = True
 
         Try
-            request = DirectCast(WebRequest.Create(url), System.Net.HttpWebRequest)
+            request = DirectCast(WebRequest.Create(addr), System.Net.HttpWebRequest)
 
             response = DirectCast(request.GetResponse(), System.Net.HttpWebResponse)
             sock = response.GetResponseStream()
             length = CInt(response.ContentLength)
 
-            fs = New FileStream(path, FileMode.Create)
+            fs = New FileStream(filename, FileMode.Create)
             Dim bytesRead As Integer = 1
 
             Dim BR(buffer - 1) As Byte
@@ -40,7 +37,6 @@ Public Class UPD
 
             sock.Close()
             fs.Close()
-            block = False
             Return ""
         Catch ex As Exception
             Return ex.Message

@@ -410,7 +410,6 @@ Module mCommon
 	REM *              ０のときは、Chは見つかりませんでした。
 	Public Function InString(Ofst As Integer, ByVal ss As String, ByVal Ch As String, Optional ByRef Length As Integer = 0, Optional ByRef Number As Integer = -1) As Integer
 		Dim res   As Integer
-		Dim max   As Integer
 		Dim i     As Integer
 		Dim r, iMin As Integer
 		Dim p()   As String
