@@ -608,11 +608,11 @@ Public Sub MakeFolderAuto(ByRef FileName As String, ByRef RootFolder As String)
 	Dim Str As String, PathData() As String
 	Dim PathBuff() As String, nIndent As Integer
 	Dim File, File1, nSerial As Integer
-	Dim Match1 As Integer
-	Dim TMP1, TMP2, TMP3 As String
+	Dim SuffixPos As Integer
+	Dim Entry, FolderName, FolderPath As String
 
 	'サポート文字
-	Const ADL_SPORTA As String = "①②③④⑤⑥⑦⑧⑨⑩⑪⑫⑬⑭⑮⑯⑰⑱⑲⑳"	'添付子
+	Const SUFFIX_MARKS As String = "①②③④⑤⑥⑦⑧⑨⑩⑪⑫⑬⑭⑮⑯⑰⑱⑲⑳"	'添付子
 
 	'ファイルオープン
 	File = OpenRead(FileName, ENUM_FILE_TYPE.TEXT)
@@ -625,7 +625,7 @@ Public Sub MakeFolderAuto(ByRef FileName As String, ByRef RootFolder As String)
 
 	Do Until EOF(File)
 		'解析
-		TMP1 = Replaces(Str, _
+		Entry = Replaces(Str, _
 												"\," & ":," & "/," & "*," & "?," & """" & ",<," & ">," & "|", _
 												"￥," & "：," & "／," & "＊," & "？," & """" & ",＜," & "＞," & "｜", _
 												",")
@@ -633,11 +633,11 @@ Public Sub MakeFolderAuto(ByRef FileName As String, ByRef RootFolder As String)
 		Str = LineInput(File)
 
 		'フォルダの指定
-		If (TMP1 <> "") And (Left(TMP1, 2) <> "／／") Then
+		If (Entry <> "") And (Left(Entry, 2) <> "／／") Then
 			'インデントを求める
-			nIndent = Get_Indent(TMP1, vbTab)
+			nIndent = Get_Indent(Entry, vbTab)
 			'無駄空白を削除してフォルダ名に適した形に加工
-			TMP2 = Get_Trim(TMP1)
+			FolderName = Get_Trim(Entry)
 
 			'ディレクトリ構造バッファの領域確保
 			ReDim Preserve PathBuff(nIndent)
@@ -645,27 +645,27 @@ Public Sub MakeFolderAuto(ByRef FileName As String, ByRef RootFolder As String)
 
 			'ファイル名を被らないようにする
 			Do Until CommonArr.HaveText(PathData(nIndent), _
-																		TMP2, _
+																		FolderName, _
 																		",", _
 																		0) = -1
-				Match1 = InStr(1, ADL_SPORTA, Right(TMP2, 1), CompareMethod.Binary)
-				If Match1 <> 0 Then
-					TMP2 = Left(TMP2, Len(TMP2) - 1) & Mid(ADL_SPORTA, Match1 + 1, 1)
+				SuffixPos = InStr(1, SUFFIX_MARKS, Right(FolderName, 1), CompareMethod.Binary)
+				If SuffixPos <> 0 Then
+					FolderName = Left(FolderName, Len(FolderName) - 1) & Mid(SUFFIX_MARKS, SuffixPos + 1, 1)
 				Else
-					TMP2 &= "①" '添付子
+					FolderName &= "①" '添付子
 				End If
 			Loop
 
-			TMP2 = CStr(IIf(nSerial <> 0, Trim(CStr(nSerial)) & " ", "")) & TMP2
+			FolderName = CStr(IIf(nSerial <> 0, Trim(CStr(nSerial)) & " ", "")) & FolderName
 
 			'フォルダ名をバッファに追加
-			PathBuff(nIndent) = TMP2
+			PathBuff(nIndent) = FolderName
 			'バッファ内容をフォルダ名とする
-			TMP3 = RootFolder & "\" & Join(PathBuff, "\")
+			FolderPath = RootFolder & "\" & Join(PathBuff, "\")
 
 			'ファイル名登録
 			PathData(nIndent) = CommonArr.AddText(PathData(nIndent) _
-																				, TMP2 _
+																				, FolderName _
 																				, ",")
 
 			If (Get_Indent(Str, vbTab) <= nIndent) Or (UCase(Str) = "END") Then
@@ -673,13 +673,13 @@ Public Sub MakeFolderAuto(ByRef FileName As String, ByRef RootFolder As String)
 				'　終端行であるから、ファイル名を解釈してファイルを生成
 
 				'ファイルオープン後、ファイルクローズ
-				File1 = OpenWrite(TMP3, ENUM_FILE_TYPE.TEXT)
+				File1 = OpenWrite(FolderPath, ENUM_FILE_TYPE.TEXT)
 				PrintLine(File1, "ElementDummy..")
 				FileClose(File1)
 			Else
 
 				'フォルダの作成
-				MakeFolder(TMP3)
+				MakeFolder(FolderPath)
 			End If
 
 			nSerial += 1
