@@ -305,10 +305,10 @@ Module CommonSort
     Function Sort_String(ByVal List() As String, ByVal Dir As SortOrder) As String()
         Dim Slist() As String = Nothing
         If IsNothing(List) Then Return Slist
-        Dim j As Integer() = Get_SortString(List, Dir)
-        ReDim Slist(UBound(j))
-        For i As Integer = 0 To UBound(j)
-            Slist(i) = List(j(i))
+        Dim Idx As Integer() = Get_SortString(List, Dir)
+        ReDim Slist(UBound(Idx))
+        For i As Integer = 0 To UBound(Idx)
+            Slist(i) = List(Idx(i))
         Next
         Return Slist
     End Function
